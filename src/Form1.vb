@@ -51,7 +51,7 @@ Public Class Form1
             MessageBox.Show("Error retrieving file: " & strErrorInfo, "GUID Updator", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
-        CreateXSNFromFiles(g_TempPath, "manifest.xsf", txtResourceFile.Text)
+        If boolStatus = True Then CreateXSNFromFiles(g_TempPath, "manifest.xsf", txtResourceFile.Text)
     End Sub
 
     Public Function GetFileContents(ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As String

@@ -54,6 +54,23 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub UpdateLeavesAnXsnWithoutManifestAsItIs()
+        Dim view = Path.Combine(work, "view1.xsl")
+        File.WriteAllText(view, "<xsl/>")
+        Dim xsn = Path.Combine(work, "a.xsn")
+        Gcab("-c", "-n", xsn, view)
+        Dim before = File.ReadAllBytes(xsn)
+
+        form = New Form1
+        form.Show()
+        form.OpenFileDialog1.FileName = xsn
+        AnswerDialogs(Sub() form.btnResourceFile.PerformClick())
+        AnswerDialogs(Sub() form.btnUpdate.PerformClick())
+
+        Assert.Equal(before, File.ReadAllBytes(xsn))
+    End Sub
+
+    <Fact>
     Public Sub ExtractionFailsWithoutCabSdkInTheWorkingDirectory()
         Environment.CurrentDirectory = work
         form = New Form1
