@@ -304,9 +304,10 @@ Public Class Form1
         ' "OpenFileDialog", which is not rooted, so Update stays disabled.
         If System.IO.Path.IsPathRooted(OpenFileDialog1.FileName) Then
             txtResourceFile.Text = OpenFileDialog1.FileName
-            ' For example, a file at C:\Forms\a.xsn gives C:\Forms\Temp as the work folder. Update
-            ' stays enabled only while a rooted path is chosen.
-            g_TempPath = IO.Path.GetDirectoryName(OpenFileDialog1.FileName) & "\Temp"
+            ' For example, a file at C:\Forms\a.xsn gives a new folder such as C:\Forms\Temp-x1y2z3w4.a5b as
+            ' the work folder, so no folder of the user's is used or deleted. Update stays enabled only
+            ' while a rooted path is chosen.
+            g_TempPath = IO.Path.GetDirectoryName(OpenFileDialog1.FileName) & "\Temp-" & IO.Path.GetRandomFileName()
             btnUpdate.Enabled = True
         Else
             txtResourceFile.Text = Nothing

@@ -38,6 +38,7 @@ Public Class Form1Tests
         File.WriteAllText(Path.Combine(source, "view1.xsl"), "<xsl/>")
         Dim xsn = Path.Combine(work, "a form.xsn")
         Gcab("-c", "-n", xsn, Path.Combine(source, "manifest.xsf"), Path.Combine(source, "view1.xsl"))
+        File.WriteAllText(Path.Combine(Directory.CreateDirectory(Path.Combine(work, "Temp")).FullName, "notes.txt"), "notes")
 
         form = New Form1
         form.Show()
@@ -46,11 +47,12 @@ Public Class Form1Tests
         AnswerDialogs(Sub() form.btnResourceFile.PerformClick())
         AnswerDialogs(Sub() form.btnUpdate.PerformClick())
 
+        Assert.Equal({"source", "Temp"}, Directory.GetDirectories(work).Select(AddressOf Path.GetFileName).OrderBy(Function(name) name))
+        Assert.Equal("notes", File.ReadAllText(Path.Combine(work, "Temp", "notes.txt")))
         Dim result = Path.Combine(work, "result")
         Gcab("-x", "-C", Directory.CreateDirectory(result).FullName, xsn)
         Assert.Equal(manifest(toAttribute), File.ReadAllText(Path.Combine(result, "manifest.xsf")))
         Assert.Equal("<xsl/>", File.ReadAllText(Path.Combine(result, "view1.xsl")))
-        Assert.False(Directory.Exists(Path.Combine(work, "Temp")))
     End Sub
 
     <Fact>
