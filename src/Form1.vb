@@ -45,7 +45,7 @@ Public Class Form1
             If boolStatus = True Then
                 MessageBox.Show("File Saved.", "GUID Updator", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
-                MessageBox.Show("Error saving file.", "GUID Updator", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Error saving file: " & strErrorInfo, "GUID Updator", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Else
             MessageBox.Show("Error retrieving file: " & strErrorInfo, "GUID Updator", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -74,7 +74,7 @@ Public Class Form1
         End Try
 
     End Function
-    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByVal ErrInfo As String = "") As Boolean
+    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
         Dim objReader As StreamWriter
         Try
