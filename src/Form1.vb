@@ -151,6 +151,7 @@ Public Class Form1
 
             'Perform the actual extraction
             strErrorInfo = ShellExecute(QuoteString(g_ExtractExe) & " " & sExtractParams & " " & QuoteString(CStr(xsnInputPath)), True)
+            If strErrorInfo <> "0" Then Throw New Exception("extract.exe did not finish in time.")
 
         Catch Ex As Exception
             Throw New Exception("Could not exctract the files from xsn.", Ex)
