@@ -224,6 +224,8 @@ Public Class Form1
 
             'Delete the temp DDF file so that it does not interfere with the packaging
             System.IO.File.Delete(sDdfPath)
+            'Delete the empty temp file that gave the cabinet its name
+            System.IO.File.Delete(sCabPath & ".tmp")
 
             'Move the cab to the xsn file
             If System.IO.File.Exists(xsnOutputPath) Then
