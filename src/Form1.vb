@@ -102,11 +102,9 @@ Public Class Form1
         Dim xdoc As New XPath.XPathDocument("syn.xml")
         Dim nav As XPath.XPathNavigator
         Dim attIter As XPath.XPathNodeIterator
-        Dim elemCount As Integer
 
         nav = xdoc.CreateNavigator()
         attIter = nav.Select("/guidsyn/group/syn")
-        elemCount = attIter.Count
 
         While attIter.MoveNext
             nav = attIter.Current
@@ -219,8 +217,7 @@ Public Class Form1
             SaveToFile(sDdfContent, sDdfPath)
 
             'Call Makecab utility to create the cab file.
-            Dim strErrorInfo As String
-            strErrorInfo = ShellExecute(QuoteString(g_MakecabExe) & " " & "/V1 /F " & QuoteString(CStr(sDdfPath)), True)
+            ShellExecute(QuoteString(g_MakecabExe) & " " & "/V1 /F " & QuoteString(CStr(sDdfPath)), True)
 
             'Delete the temp DDF file so that it does not interfere with the packaging
             System.IO.File.Delete(sDdfPath)
