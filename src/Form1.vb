@@ -217,7 +217,7 @@ Public Class Form1
             SaveToFile(sDdfContent, sDdfPath)
 
             'Call Makecab utility to create the cab file.
-            ShellExecute(QuoteString(g_MakecabExe) & " " & "/V1 /F " & QuoteString(CStr(sDdfPath)), True)
+            ShellExecute(QuoteString(g_MakecabExe) & " " & "/V1 /F " & QuoteString(sDdfPath), True)
 
             'Delete the temp DDF file so that it does not interfere with the packaging
             System.IO.File.Delete(sDdfPath)
@@ -269,15 +269,15 @@ Public Class Form1
         textWriter = Nothing
     End Function
 
-    Function PathCombine(ByVal dir, ByVal [file]) As String
-        Return CStr(System.IO.Path.Combine(CStr(dir), CStr([file])))
+    Function PathCombine(ByVal dir, ByVal file) As String
+        Return System.IO.Path.Combine(CStr(dir), CStr(file))
     End Function
 
     ''' <summary>
     ''' The quotes keep a path with spaces as a single command-line argument.
     ''' </summary>
-    Function QuoteString(ByVal str As [String]) As [String]
-        Return """" & [str] & """"
+    Function QuoteString(ByVal str As String) As String
+        Return """" & str & """"
     End Function
 
     ' <summary>
@@ -287,13 +287,13 @@ Public Class Form1
     ' If process fails to start an error is thrown.
     ' This method centralizes both creation and error handing for running the command. 
     ' </summary>
-    Function ShellExecute(ByVal str As [String], _
-                          ByVal flagWait As Boolean) As [String]
+    Function ShellExecute(ByVal str As String, _
+                          ByVal flagWait As Boolean) As String
         ' Every call is forced to wait, so packaging never starts before extraction has finished.
         If flagWait = False Then flagWait = True
         ' Shell waits at most 60000 ms (60 seconds). It returns 0 if the process ended in time,
         ' otherwise the process ID, which is converted here to a string.
-        Return Shell([str], AppWinStyle.Hide, flagWait, 60000)
+        Return Shell(str, AppWinStyle.Hide, flagWait, 60000)
     End Function
 
     Private Sub btnResourceFile_Click(ByVal sender As System.Object, _
